@@ -62,6 +62,11 @@ Friend Module Bantu
         Sql("INSERT INTO TblSubjek (fKodeSubjek, fNamaSubjek) VALUES (@p0, @p1)", kode, nama)
     End Sub
 
+    Public Sub Transaksi(id As Long, nama As String, jumlah As Object, status As String, tanggal As String, penerima As String)
+        Sql("INSERT INTO TblTransaksi (id, fKodeSubjek, fNamaSubjek, fjumlah, fStatus, fTanggal, fJam, fKeterangan, fPenerima) " &
+            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)", id, "K-" & nama, nama, jumlah, status, tanggal, "10:00:00", "Ket " & id, penerima)
+    End Sub
+
     ''' <summary>
     ''' Sends a key to a control (or a form, for its KeyPreview handler) as its message loop would.
     ''' </summary>

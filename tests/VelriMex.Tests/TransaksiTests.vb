@@ -168,7 +168,8 @@ Public Class TransaksiTests
 
     <Fact>
     Public Sub HapusMenghapusDanMenampilkanBerikutnya()
-        Using f = BukaDengan(3, 5, 9)
+        Using f = BukaDengan(3, 5, 9, 12)
+            f.menuSebelumnya.PerformClick()
             f.menuSebelumnya.PerformClick()
             f.menuHapus.PerformClick()
             Assert.False(f.menuInput.Enabled OrElse f.menuSebelumnya.Enabled)

@@ -25,11 +25,11 @@ Friend Module Bantu
         File.Copy(Path.Combine(Application.StartupPath, "dbkosong.sqlite"), DbFile, True)
         Pesan.Clear()
         Jawaban.Clear()
-        If Penjawab Is Nothing Then
-            Penjawab = New Timer With {.Interval = 50}
-            AddHandler Penjawab.Tick, AddressOf JawabPesan
-            Penjawab.Start()
-        End If
+        ' A WinForms timer ticks on the thread that made it, so each test makes its own.
+        Penjawab?.Dispose()
+        Penjawab = New Timer With {.Interval = 50}
+        AddHandler Penjawab.Tick, AddressOf JawabPesan
+        Penjawab.Start()
     End Sub
 
     Private Sub JawabPesan(sender As Object, e As EventArgs)

@@ -569,9 +569,10 @@ Public Class fLaporan
 
                 ' Rows of one subject must come out next to each other, because the grouping
                 ' starts a new group whenever the name changes. NOCASE here matches the
-                ' case-insensitive name comparison used there. id is the last tie-breaker, so rows
-                ' with the same date and time keep a fixed order.
-                sql &= "ORDER BY fNamasubjek COLLATE NOCASE ASC, fTanggal ASC, fJam ASC, id ASC"
+                ' case-insensitive name comparison used there. The dd-MM-yyyy date is sorted as
+                ' yyyyMMdd. id is the last tie-breaker, so rows with the same date and time keep a
+                ' fixed order.
+                sql &= "ORDER BY fNamasubjek COLLATE NOCASE ASC, substr(fTanggal,7,4) || substr(fTanggal,4,2) || substr(fTanggal,1,2) ASC, fJam ASC, id ASC"
 
                 Using cmd As New SQLiteCommand(sql, conn)
                     ' Each parameter is added under exactly the same condition as its clause
@@ -791,7 +792,7 @@ Public Class fLaporan
 
         Dim result As Decimal
 
-        If Decimal.TryParse(nilai.ToString(),
+        If Decimal.TryParse(Convert.ToString(nilai, CultureInfo.InvariantCulture),
                             NumberStyles.Any,
                             CultureInfo.InvariantCulture,
                             result) Then
@@ -1042,6 +1043,10 @@ Public Class fLaporan
         End If
 
         Try
+            ' A fresh PrinterSettings selects the system default printer each time. It is set
+            ' first, because setting it replaces the default page settings with the printer's.
+            PrintDocumentLaporan.PrinterSettings = New PrinterSettings()
+
             ' PaperSize takes hundredths of an inch, so 850 by 1300 is 8.5 by 13 inches, turned to
             ' landscape below. Margins of 40 are 0.4 inch.
             PrintDocumentLaporan.DefaultPageSettings.PaperSize =
@@ -1050,9 +1055,6 @@ Public Class fLaporan
             PrintDocumentLaporan.DefaultPageSettings.Landscape = True
             PrintDocumentLaporan.DefaultPageSettings.Margins =
                 New Margins(40, 40, 40, 40)
-
-            ' A fresh PrinterSettings selects the system default printer each time.
-            PrintDocumentLaporan.PrinterSettings = New PrinterSettings()
 
             PrintPreviewLaporan.Document = PrintDocumentLaporan
             PrintPreviewLaporan.WindowState = FormWindowState.Maximized

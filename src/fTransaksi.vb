@@ -202,7 +202,7 @@ Public Class fTransaksi
             Return ""
         End If
         Dim nilaiDecimal As Decimal
-        If Decimal.TryParse(nilai.ToString, NumberStyles.Any, CultureInfo.InvariantCulture, nilaiDecimal) Then
+        If Decimal.TryParse(Convert.ToString(nilai, CultureInfo.InvariantCulture), NumberStyles.Any, CultureInfo.InvariantCulture, nilaiDecimal) Then
             Return Decimal.Truncate(nilaiDecimal).ToString("0")
         End If
         Return nilai.ToString

@@ -87,6 +87,20 @@ Friend Module Bantu
     End Sub
 
     ''' <summary>
+    ''' Runs the steps in the Indonesian culture, whose decimal separator is the comma, then
+    ''' restores the culture.
+    ''' </summary>
+    Public Sub BudayaIndonesia(langkah As Action)
+        Dim budaya = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("id-ID")
+        Try
+            langkah()
+        Finally
+            Globalization.CultureInfo.CurrentCulture = budaya
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Shows a new form and lets it finish loading.
     ''' </summary>
     Public Function Buka(Of T As {Form, New})() As T

@@ -105,7 +105,8 @@ Public Class LaporanTests
     Public Sub FilterSubjekDanStatus()
         Using f = BukaLaporan()
             Tampilkan(f, "01-11-2026", "31-12-2026", "andi", "Budi", "", "")
-            Assert.Equal({"Ket 1", "Ket 2", "Ket 3", "Ket 5"}, Keterangan(f).OrderBy(Function(k) k))
+            ' Andi's rows come in date order, 30-11 before 01-12.
+            Assert.Equal({"Ket 5", "Ket 1", "Ket 2", "Ket 3"}, Keterangan(f))
 
             Tampilkan(f, "01-11-2026", "31-12-2026", "", "", "", "Keluar")
             Assert.Equal({"Ket 3", "Ket 4"}, Keterangan(f))
@@ -123,7 +124,8 @@ Public Class LaporanTests
         Transaksi(1, "Andi", 1000, "Masuk", "01-12-2026", "Eko")
         Transaksi(2, "andi", 2500.9, "Keluar", "02-12-2026", "Eko")
         Using f = Buka(Of fLaporan)()
-            Tampilkan(f, "01-12-2026", "31-12-2026", "", "", "", "")
+            ' 2500.9 counts as 2500.9 also where the comma is the decimal separator.
+            BudayaIndonesia(Sub() Tampilkan(f, "01-12-2026", "31-12-2026", "", "", "", ""))
             Assert.Equal({"1", "2", "", ""}, Baris(f).Select(Function(b) b.Split("|"c)(0)))
             Assert.Equal("||||Sub Saldo : -1.500||", Baris(f)(2))
             Assert.Equal("||||TOTAL SALDO : -1.500||", Baris(f)(3))

@@ -47,6 +47,10 @@ Public Class TransaksiTests
             f.menuSebelumnya.PerformClick()
             Assert.Equal("1", f.lblNomor.Text)
             Assert.Equal("1500", f.txtJumlah.Text)
+            ' Where the comma is the decimal separator, the stored 1500.75 still shows as 1500.
+            BudayaIndonesia(Sub() f.menuBerikutnya.PerformClick())
+            BudayaIndonesia(Sub() f.menuSebelumnya.PerformClick())
+            Assert.Equal("1500", f.txtJumlah.Text)
             Assert.Equal("Masuk", f.txtStatus.Text)
             Assert.Equal("Citra", f.txtPenerima.Text)
             f.menuSebelumnya.PerformClick()

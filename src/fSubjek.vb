@@ -613,8 +613,9 @@ Public Class fSubjek
                 TutupPencarian()
             ElseIf ModeSekarang = ModeForm.InputBaru OrElse ModeSekarang = ModeForm.EditData Then
                 ' Escape goes through the same handlers as the buttons so cancelling behaves
-                ' identically by keyboard and mouse.
-                btnTidak.PerformClick()
+                ' identically by keyboard and mouse. The handler is called directly, because Tidak
+                ' is still hidden before Enter in the name field and PerformClick ignores it then.
+                btnTidak_Click(btnTidak, EventArgs.Empty)
             ElseIf ModeSekarang = ModeForm.KonfirmasiHapus Then
                 btnBatal.PerformClick()
             End If

@@ -312,6 +312,13 @@ Public Class fTransaksi
         ' Hidden so that saving is only offered after the fields are walked through with Enter.
         btnSimpan.Visible = False
         btnTidak.Visible = False
+        ' The menus stay off until Simpan or Tidak, whose SetModeLihat turns them back on.
+        menuInput.Enabled = False
+        menuEdit.Enabled = False
+        menuCari.Enabled = False
+        menuSebelumnya.Enabled = False
+        menuBerikutnya.Enabled = False
+        menuHapus.Enabled = False
 
         cmbSubjek.Focus()
         If cmbSubjek.Items.Count > 0 Then cmbSubjek.DroppedDown = True
@@ -653,6 +660,12 @@ Public Class fTransaksi
         txtJam.Enabled = False
         btnSimpan.Visible = False
         btnTidak.Visible = False
+        menuInput.Enabled = False
+        menuEdit.Enabled = False
+        menuCari.Enabled = False
+        menuSebelumnya.Enabled = False
+        menuBerikutnya.Enabled = False
+        menuHapus.Enabled = False
 
         cmbSubjek.Focus()
         If cmbSubjek.Items.Count > 0 Then cmbSubjek.DroppedDown = True

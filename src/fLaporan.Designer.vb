@@ -54,7 +54,7 @@ Partial Class fLaporan
         txtStatusMulai = New TextBox()
         txtStatusAkhir = New TextBox()
         dgvLaporan = New DataGridView()
-        Label1 = New Label()
+        lblSubjekAkhir = New Label()
         Txtsubjekakhir = New TextBox()
         Cmbsubjekmulai = New ComboBox()
         Cmbsubjekakhir = New ComboBox()
@@ -192,14 +192,14 @@ Partial Class fLaporan
         dgvLaporan.Size = New Size(1040, 470)
         dgvLaporan.TabIndex = 9
         ' 
-        ' Label1
+        ' lblSubjekAkhir
         ' 
-        Label1.AutoSize = True
-        Label1.Location = New Point(268, 87)
-        Label1.Name = "Label1"
-        Label1.Size = New Size(70, 15)
-        Label1.TabIndex = 16
-        Label1.Text = "Subek Akhir"
+        lblSubjekAkhir.AutoSize = True
+        lblSubjekAkhir.Location = New Point(268, 87)
+        lblSubjekAkhir.Name = "lblSubjekAkhir"
+        lblSubjekAkhir.Size = New Size(70, 15)
+        lblSubjekAkhir.TabIndex = 16
+        lblSubjekAkhir.Text = "Subek Akhir"
         ' 
         ' Txtsubjekakhir
         ' 
@@ -250,7 +250,7 @@ Partial Class fLaporan
         Controls.Add(Cmbsubjekakhir)
         Controls.Add(Cmbsubjekmulai)
         Controls.Add(Txtsubjekakhir)
-        Controls.Add(Label1)
+        Controls.Add(lblSubjekAkhir)
         Controls.Add(dgvLaporan)
         Controls.Add(txtStatusAkhir)
         Controls.Add(txtStatusMulai)
@@ -274,7 +274,7 @@ Partial Class fLaporan
         PerformLayout()
     End Sub
 
-    Friend WithEvents Label1 As Label
+    Friend WithEvents lblSubjekAkhir As Label
     Friend WithEvents Txtsubjekakhir As TextBox
     Friend WithEvents Cmbsubjekmulai As ComboBox
     Friend WithEvents Cmbsubjekakhir As ComboBox

@@ -154,7 +154,7 @@ Public Class LaporanTests
     End Sub
 
     <Fact>
-    Public Sub EkspordanCetakDitolakSebelumAdaLaporan()
+    Public Sub EksporDanCetakDitolakSebelumAdaLaporan()
         Using f = BukaLaporan()
             f.menuConvertExcel.PerformClick()
             f.menuConvertPDF.PerformClick()
